@@ -1,0 +1,2 @@
+Partial Class ScontisticaDataSet
+End Class
