@@ -975,7 +975,7 @@ Namespace Manager
                     Dim datasize As Integer
 
                     ZipFiles = New ZipOutputStream(File.Create(ZipFileName))
-                    Dim Crc As ICSharpCode.SharpZipLib.Checksums.Crc32 = New ICSharpCode.SharpZipLib.Checksums.Crc32()
+                    Dim Crc As ICSharpCode.SharpZipLib.Checksum.Crc32 = New ICSharpCode.SharpZipLib.Checksum.Crc32()
                     ZipFiles.SetLevel(LivelloCompressione)
 
                     For Each RemoteFile As String In sourceFiles
@@ -993,7 +993,7 @@ Namespace Manager
                         Do While ZipFile.Position < ZipFile.Length
                             datasize = ZipFile.Read(buffer, 0, buffer.Length)
                             ZipFiles.Write(buffer, 0, datasize)
-                            Crc.Update(buffer, 0, datasize)
+                            Crc.Update(New ArraySegment(Of Byte)(buffer, 0, datasize))
                         Loop
 
                         ' CRC, size and the file's creation time are set on the entry after its

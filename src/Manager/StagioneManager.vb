@@ -199,7 +199,7 @@ Public Class Stagione
         comElimina.Parameters("@Anno").Value = Anno
         ' The season is stored by its enum name ("AI" or "PE"), not by its number.
         comElimina.Parameters("@Stagione").Value = [Enum].GetName(GetType(TipoStagione), mTipoStagione)
-        comElimina.Parameters("@Negozio").Value = appNegozio.IDNegozio
+        comElimina.Parameters("@Negozio").Value = appNegozio.CodiceNegozio
 
         ' Deleting a season that does not exist affects no rows and does not raise an error.
         Using objtc2 As New TransactionScope(TransactionScopeOption.Required, fendalia.common.SQLDatabase.objTO)
@@ -228,7 +228,7 @@ Public Class Stagione
         If DataFine Is Nothing OrElse DataInizio <= DataFine Then
             comCerca.Parameters("@Anno").Value = Anno
             comCerca.Parameters("@Stagione").Value = [Enum].GetName(GetType(TipoStagione), mTipoStagione)
-            comCerca.Parameters("@Negozio").Value = appNegozio.IDNegozio
+            comCerca.Parameters("@Negozio").Value = appNegozio.CodiceNegozio
 
             ' The count and the write run in one scope and commit together. Leaving before
             ' Complete rolls both back.
@@ -251,7 +251,7 @@ Public Class Stagione
                             End If
                             comAggiorna.Parameters("@DataMod").Value = Now
                             comAggiorna.Parameters("@UserMod").Value = fendalia.common.CurrentUser.GetInstance().Nome
-                            comAggiorna.Parameters("@IDNegozio").Value = appNegozio.IDNegozio
+                            comAggiorna.Parameters("@IDNegozio").Value = appNegozio.CodiceNegozio
                             comAggiorna.Parameters("@Anno").Value = Anno
                             comAggiorna.Parameters("@Stagione").Value = [Enum].GetName(GetType(TipoStagione), mTipoStagione)
                             comAggiorna.Parameters("@Nota1").Value = ""
@@ -262,7 +262,7 @@ Public Class Stagione
                         Else
                             'inserimento
                             comInserisci.Parameters("@IDStagione").Value = getIdStagione()
-                            comInserisci.Parameters("@IDNegozio").Value = appNegozio.IDNegozio
+                            comInserisci.Parameters("@IDNegozio").Value = appNegozio.CodiceNegozio
                             comInserisci.Parameters("@DataInizio").Value = DataInizio
                             If DataFine Is Nothing Then
                                 comInserisci.Parameters("@DataFine").Value = DBNull.Value
@@ -332,7 +332,7 @@ Public Class Stagione
             Using objConnection As System.Data.Common.DbConnection = fendalia.common.SQLDatabase.getNewOpenConnection()
                 comCerca.Connection = objConnection
                 comCerca.Parameters("@Data").Value = Data
-                comCerca.Parameters("@Negozio").Value = appNegozio.IDNegozio
+                comCerca.Parameters("@Negozio").Value = appNegozio.CodiceNegozio
                 Anno = comCerca.ExecuteScalar()
             End Using
             Return Anno
