@@ -1,0 +1,20 @@
+#!/usr/bin/env bash
+# Builds the program and its tests, starts what the tests talk to (the SQL Server stand-in on port
+# 14331), runs the tests under a display and stops the stand-in again.
+set -u
+cd "$(dirname "$0")/.."
+dotnet build tests/Scontistica.Tests/Scontistica.Tests.vbproj -nologo -v q || exit 1
+dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q || exit 1
+work=$(mktemp -d)
+dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll 14331 "$work/db" src/Database/Scontistica.sql > "$work/sql.log" 2>&1 &
+sql=$!
+trap 'kill $sql 2>/dev/null; rm -rf "$work"' EXIT
+for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/14331) 2>/dev/null && break; sleep 0.2; done
+cd tests/Scontistica.Tests/bin/Debug
+MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Scontistica.Tests.dll -noshadow | tee "$work/out.txt"
+rc=${PIPESTATUS[0]}
+sum=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$work/out.txt" | tail -1 | tr -dc '0-9 ')
+set -- $sum
+[ $# -eq 4 ] && echo "$(($1 - $2 - $3 - $4)) passed, $(($2 + $3)) failed, $4 skipped"
+[ $rc -ne 0 ] && cat "$work/sql.log"
+exit $rc
