@@ -819,7 +819,7 @@ Public Class frmMain
 
                 ' DateDiff counts calendar-day boundaries, so a voucher is rejected on its expiry
                 ' day as well as after it. A voucher expiring tomorrow gives -1 and passes.
-                If DateDiff(DateInterval.Day, CDate(dblln("DataScadenza")), Now) >= 0 Then
+                If DateDiff(DateInterval.Day, CDate(dblln("DataScadenza")).Date, Now.Date) >= 0 Then
                     dblln.Close()
                     Console.Beep(430, 500)
                     frmMsgBox.MostraMessaggio("ATTENZIONE! Lo sconto è SCADUTO! Impossibile utilizzarlo.", frmMsgBox.tipoFinestra.Ok, frmMsgBox.defaultposition.Si, "SCONTO SCADUTO")

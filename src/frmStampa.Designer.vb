@@ -17,35 +17,32 @@ Partial Class frmStampa
 
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
-        Me.docStampa = New System.Drawing.Printing.PrintDocument()
-        Me.ppcAnteprima = New System.Windows.Forms.PrintPreviewControl()
+        Me.pnlPagine = New System.Windows.Forms.FlowLayoutPanel()
         Me.SuspendLayout()
         '
-        'docStampa
+        'pnlPagine
         '
-        Me.docStampa.DocumentName = "Sconti"
-        '
-        'ppcAnteprima
-        '
-        Me.ppcAnteprima.Dock = System.Windows.Forms.DockStyle.Fill
-        Me.ppcAnteprima.Location = New System.Drawing.Point(0, 0)
-        Me.ppcAnteprima.Name = "ppcAnteprima"
-        Me.ppcAnteprima.Size = New System.Drawing.Size(800, 600)
-        Me.ppcAnteprima.TabIndex = 0
-        Me.ppcAnteprima.Zoom = 0.75R
+        Me.pnlPagine.AutoScroll = True
+        Me.pnlPagine.BackColor = System.Drawing.Color.Gray
+        Me.pnlPagine.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.pnlPagine.FlowDirection = System.Windows.Forms.FlowDirection.TopDown
+        Me.pnlPagine.Location = New System.Drawing.Point(0, 0)
+        Me.pnlPagine.Name = "pnlPagine"
+        Me.pnlPagine.Size = New System.Drawing.Size(880, 700)
+        Me.pnlPagine.TabIndex = 0
+        Me.pnlPagine.WrapContents = False
         '
         'frmStampa
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.ClientSize = New System.Drawing.Size(800, 600)
-        Me.Controls.Add(Me.ppcAnteprima)
+        Me.ClientSize = New System.Drawing.Size(880, 700)
+        Me.Controls.Add(Me.pnlPagine)
         Me.Name = "frmStampa"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Stampa Sconti"
         Me.ResumeLayout(False)
 
     End Sub
-    Friend WithEvents docStampa As System.Drawing.Printing.PrintDocument
-    Friend WithEvents ppcAnteprima As System.Windows.Forms.PrintPreviewControl
+    Friend WithEvents pnlPagine As System.Windows.Forms.FlowLayoutPanel
 End Class

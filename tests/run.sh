@@ -3,8 +3,8 @@
 # 14331), runs the tests under a display and stops the stand-in again.
 set -u
 cd "$(dirname "$0")/.."
-dotnet build tests/Scontistica.Tests/Scontistica.Tests.vbproj -nologo -v q || exit 1
-dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q || exit 1
+dotnet build tests/Scontistica.Tests/Scontistica.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
+dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 work=$(mktemp -d)
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll 14331 "$work/db" src/Database/Scontistica.sql > "$work/sql.log" 2>&1 &
 sql=$!

@@ -11,7 +11,7 @@ Public Module Ambiente
 
     Public ReadOnly Cartella As String = AppDomain.CurrentDomain.BaseDirectory
     Public ReadOnly FileGenerale As String = Path.Combine(Cartella, "ConfigurationFiles", "Generale.xml")
-    Private ReadOnly GeneraleOriginale As String = File.ReadAllText(FileGenerale)
+    Private ReadOnly GeneraleOriginale As String = File.ReadAllText(Path.Combine(Cartella, "GeneraleOriginale.xml"))
     Public ReadOnly ConnectionString As String = ConfigurationManager.ConnectionStrings("Scontistica.My.MySettings.ConnectionString").ConnectionString
 
     ''' <summary>The texts of the message windows closed by Esegui.</summary>

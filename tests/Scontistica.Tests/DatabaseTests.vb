@@ -1,0 +1,63 @@
+Imports System.Data.SqlClient
+Imports Scontistica.fendalia.common
+
+''' <summary>The program's start in both modes, and the database rules the jobs rest on.</summary>
+Public Class DatabaseTests
+
+    Private Shared Sub DueInsiemi()
+        Sql("INSERT INTO Insieme (ID, DataCreazione, ChiaveCript, Note, UserIns, DataIns) VALUES (1, '2026-01-10 10:00:00.000', '1234', 'Tot: 2', 'SCO', '2026-01-10 10:00:00.000')")
+        Sql("INSERT INTO Insieme (ID, DataCreazione, ChiaveCript, Note, UserIns, DataIns) VALUES (2, '2026-01-11 10:00:00.000', '1234', 'Tot: 1', 'SCO', '2026-01-11 10:00:00.000')")
+    End Sub
+
+    <Fact>
+    Public Sub J1_ServerStart_ShowsBothTabsAndTheBatches()
+        Prepara("Modalita=SERVER")
+        DueInsiemi()
+        Dim frm As Scontistica.frmMain = ApriMain()
+        Try
+            Assert.True(frm.tabGestione.Enabled)
+            Assert.True(frm.tabScarico.Enabled)
+            Assert.Equal({1, 2}, frm.grdGriglia.GetRows().Select(Function(r) CInt(r.Cells("ID").Value)).ToArray())
+        Finally
+            Chiudi(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub J2_ClientStart_DisablesManagementAndSelectsScan()
+        Prepara("Modalita=CLIENT", "IDNegozio=NEG01")
+        Sql("INSERT INTO Negozio (IDNegozio, IDCliente, Descrizione) VALUES ('NEG01', 1, 'Negozio Uno')")
+        Dim frm As Scontistica.frmMain = ApriMain()
+        Try
+            Assert.False(frm.tabGestione.Enabled)
+            Assert.True(frm.tabScarico.Enabled)
+            Assert.True(frm.tabScarico.Selected)
+        Finally
+            Chiudi(frm)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub Contatore_ReturnsAndStoresTheNextValue_ZeroWhenMissing()
+        Prepara()
+        SQLDatabase.ConnectionString = ConnectionString
+        Sql("UPDATE Contatore SET Valore = 41, Incremento = 1 WHERE IDContatore = 'Insieme'")
+        Using cn = SQLDatabase.getNewOpenConnection()
+            Assert.Equal(42L, ContatoreManager.getInstance.getLngContatore(cn, "Insieme"))
+            Assert.Equal(0L, ContatoreManager.getInstance.getLngContatore(cn, "Manca"))
+        End Using
+        Assert.Equal(42, CInt(Sql("SELECT Valore FROM Contatore WHERE IDContatore = 'Insieme'")))
+    End Sub
+
+    <Fact>
+    Public Sub ParameterWithoutValue_IsRefusedWith8178()
+        Prepara()
+        SQLDatabase.ConnectionString = ConnectionString
+        Dim cmd = Scontistica.MyCastDB.NuovoCommand("SELECT COUNT(*) FROM Sconto WHERE Stato = @Stato", SQLDatabase.getDefaultOpenConnection())
+        cmd.Parameters.Add(Scontistica.MyCastDB.NuovoParametro("@Stato", Scontistica.MyCastDB.tipiDati.Intero))
+        Dim ex = Assert.Throws(Of SqlException)(Sub() cmd.ExecuteScalar())
+        Assert.Equal(8178, ex.Number)
+        Assert.Contains("expects the parameter '@Stato', which was not supplied", ex.Message)
+    End Sub
+
+End Class
