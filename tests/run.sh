@@ -1,6 +1,7 @@
 #!/usr/bin/env bash
 # Builds the program and its tests, starts what the tests talk to (the SQL Server stand-in on port
-# 14331), runs the tests under a display and stops the stand-in again.
+# 14331, the FTP server on port 2122 with the shops NEG01 and NEG02), runs the tests under a display
+# and stops both again.
 set -u
 cd "$(dirname "$0")/.."
 dotnet build tests/Scontistica.Tests/Scontistica.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
@@ -8,8 +9,13 @@ dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q -clp:ErrorsOnly || ex
 work=$(mktemp -d)
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll 14331 "$work/db" src/Database/Scontistica.sql > "$work/sql.log" 2>&1 &
 sql=$!
-trap 'kill $sql 2>/dev/null; rm -rf "$work"' EXIT
-for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/14331) 2>/dev/null && break; sleep 0.2; done
+/usr/bin/python3 tools/ftpserver.py 2122 "$work/ftp" scontistica NEG01 NEG02 > "$work/ftp.log" 2>&1 &
+ftp=$!
+trap 'kill $sql $ftp 2>/dev/null; rm -rf "$work"' EXIT
+for port in 14331 2122; do
+  for i in $(seq 100); do (exec 3<>/dev/tcp/127.0.0.1/$port) 2>/dev/null && break; sleep 0.2; done
+done
+export SCONTISTICA_FTP_ROOT="$work/ftp"
 cd tests/Scontistica.Tests/bin/Debug
 MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Scontistica.Tests.dll -noshadow | tee "$work/out.txt"
 rc=${PIPESTATUS[0]}

@@ -899,10 +899,10 @@ Namespace Manager
                     Dim theEntry As ZipEntry
                     Dim filepath As FileStream
                     Dim zipMode As ZipFile = New ZipFile(fpath)
-                    ' The trailing backslash limits the prefix test below to paths inside this
+                    ' The trailing separator limits the prefix test below to paths inside this
                     ' folder. With a destination of C:\t\x, a resolved entry of C:\t\x2\a.xml
                     ' fails the test instead of passing.
-                    Dim baseFullPath As String = Path.GetFullPath(destPath).TrimEnd("\"c, "/"c) & "\"
+                    Dim baseFullPath As String = Path.GetFullPath(destPath).TrimEnd("\"c, "/"c) & Path.DirectorySeparatorChar
                     For Each theEntry In zipMode
                         If Not theEntry.IsDirectory Then
                             ' Entry names are resolved against the destination. Any entry that

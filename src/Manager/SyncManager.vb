@@ -284,6 +284,7 @@ Public Class SyncManager
                         DA = MyCastDB.NuovoDataAdapter(cmdSconto_Server)
                     Else
                         cmdSconto_Client.Parameters("@DataMinimaModifica").Value = DateAdd(DateInterval.Month, intMesiARitroso, dtaSincronizzazione)
+                        cmdSconto_Client.Parameters("@DataMinimaCreazione").Value = DateAdd(DateInterval.Month, intMesiARitroso, dtaSincronizzazione)
                         cmdSconto_Client.Parameters("@Stato").Value = 1
                         cmdSconto_Client.Connection = cn
                         DA = MyCastDB.NuovoDataAdapter(cmdSconto_Client)

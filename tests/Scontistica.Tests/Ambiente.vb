@@ -70,8 +70,9 @@ Public Module Ambiente
         End Using
     End Sub
 
-    ''' <summary>The main window as the program starts it, loaded and shown.</summary>
+    ''' <summary>The main window as the program starts it (a new one), loaded and shown.</summary>
     Public Function ApriMain() As Scontistica.frmMain
+        Scontistica.My.MyProject.Forms.frmMain = Nothing
         Dim frm As Scontistica.frmMain = Scontistica.My.MyProject.Forms.frmMain
         Esegui(Sub()
                    frm.Show()
