@@ -13,14 +13,15 @@ Namespace AutoUpdate
 
         ''' <summary>
         ''' True only when RemoteIPPing answers and RemotePath/Version.txt holds a version newer than
-        ''' the running program's; False when either can't be reached or the version is not newer.
+        ''' the program's that calls it; False when either can't be reached or the version is not newer.
         ''' </summary>
+        <System.Runtime.CompilerServices.MethodImpl(System.Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Public Function AutoUpdate(ByVal ApplicationName As String, ByVal RemotePath As String, ByVal RemoteIPPing As String,
                                    ByVal User As String, ByVal Password As String, ByVal CodiciNegozi As List(Of String)) As Boolean
             Try
                 If RemoteIPPing <> "" Then Leggi(RemoteIPPing)
                 Dim remota As New Version(Leggi(RemotePath.TrimEnd("/"c) & "/Version.txt").Trim())
-                Dim programma As Assembly = If(Assembly.GetEntryAssembly(), Assembly.GetCallingAssembly())
+                Dim programma As Assembly = Assembly.GetCallingAssembly()
                 Return remota > programma.GetName().Version
             Catch ex As Exception
                 Return False
