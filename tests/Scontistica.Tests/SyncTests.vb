@@ -87,12 +87,13 @@ Public Class SyncTests
 
         ' The timer takes the same path with its messages logged instead of shown.
         Dim log As String = Path.Combine(Cartella, "Logs", "SystemLog.txt")
-        Dim prima As Integer = File.ReadAllText(log).Split({"Nessun dato di importazione presente!"}, StringSplitOptions.None).Length
+        Dim righe = Function() If(File.Exists(log), File.ReadAllText(log).Split({"Nessun dato di importazione presente!"}, StringSplitOptions.None).Length, 1)
+        Dim prima As Integer = righe()
         frm = ApriMain()
         Esegui(Sub() GetType(Scontistica.frmMain).GetMethod("ComandoImporta", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm, {False}))
         Chiudi(frm)
         Assert.Single(Messaggi)
-        Assert.Equal(prima + 1, File.ReadAllText(log).Split({"Nessun dato di importazione presente!"}, StringSplitOptions.None).Length)
+        Assert.Equal(prima + 1, righe())
 
         Sito("CLIENT", "ftp://127.0.0.1:2199/")
         frm = ApriMain()
