@@ -140,6 +140,7 @@ Public Class VoucherTests
             Assert.Equal({"ATTENZIONE! Lo sconto è SCADUTO! Impossibile utilizzarlo.", "ATTENZIONE! Buono appena letto!", "Codice non Trovato"}, Messaggi)
             Assert.Equal(1, frm.grdBuoni.Rows.Count)
             Assert.Equal("20", frm.lblSconto.Text)
+            Assert.Equal("67", frm.lblImportoMinimo.Text)
         Finally
             Chiudi(frm)
         End Try
