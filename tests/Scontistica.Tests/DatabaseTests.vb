@@ -50,6 +50,30 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub TransactionScopeWithoutComplete_LeavesNothingBehind()
+        ' The connection enlists in the scope, as SqlClient does by default. The save of
+        ' frmCreaInsieme fails half way: its counters (a transaction nested in the scope's) and its
+        ' batch are rolled back with the scope. Under Mono the scope's Dispose then throws (README).
+        Prepara()
+        SQLDatabase.ConnectionString = ConnectionString.Replace("Enlist=false", "Enlist=true")
+        Try
+            Using f As New Scontistica.frmCreaInsieme
+                Esegui(Sub()
+                           f.Show()
+                           f.txtValore.Text = "10"
+                           f.txtQta.Text = "tre"
+                           f.btnSalva.PerformClick()
+                       End Sub)
+            End Using
+            Assert.StartsWith("ERRORE nella creazione degli sconti.", Assert.Single(Messaggi))
+            Assert.Equal(0, CInt(Sql("SELECT COUNT(*) FROM Insieme")))
+            Assert.Equal(0, CInt(Sql("SELECT SUM(Valore) FROM Contatore")))
+        Finally
+            SQLDatabase.ConnectionString = ConnectionString
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub ParameterWithoutValue_IsRefusedWith8178()
         Prepara()
         SQLDatabase.ConnectionString = ConnectionString
