@@ -102,8 +102,6 @@ Namespace Janus.Windows.GridEX
     Public Class GridEX
         Inherits DataGridView
 
-        Private mDataSource As Object
-
         Public Sub New()
             Me.ReadOnly = True
             AllowUserToAddRows = False
@@ -116,16 +114,6 @@ Namespace Janus.Windows.GridEX
         Public Property Hierarchical As Boolean
         Public Property VisualStyle As VisualStyle
         Public Property VisualStyleManager As Common.VisualStyleManager
-
-        Public Shadows Property DataSource As Object
-            Get
-                Return mDataSource
-            End Get
-            Set(value As Object)
-                mDataSource = value
-                MyBase.DataSource = value
-            End Set
-        End Property
 
         Public Shadows Property SelectionMode As SelectionMode
             Get
@@ -176,12 +164,13 @@ Namespace Janus.Windows.GridEX
 
         ''' <summary>Reads the data source again, so rows added to a plain list are shown.</summary>
         Public Sub Refetch()
-            Dim bs As BindingSource = TryCast(mDataSource, BindingSource)
+            Dim origine As Object = DataSource
+            Dim bs As BindingSource = TryCast(origine, BindingSource)
             If bs IsNot Nothing Then
                 bs.ResetBindings(False)
             Else
-                MyBase.DataSource = Nothing
-                MyBase.DataSource = mDataSource
+                DataSource = Nothing
+                DataSource = origine
             End If
         End Sub
     End Class

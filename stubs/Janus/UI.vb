@@ -44,15 +44,6 @@ Namespace Janus.Windows.UI.Tab
                 If value AndAlso tabs IsNot Nothing Then tabs.SelectedTab = Me
             End Set
         End Property
-
-        Public Shadows Property Enabled As Boolean
-            Get
-                Return MyBase.Enabled
-            End Get
-            Set(value As Boolean)
-                MyBase.Enabled = value
-            End Set
-        End Property
     End Class
 
 End Namespace

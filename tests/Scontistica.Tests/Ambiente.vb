@@ -81,6 +81,11 @@ Public Module Ambiente
         Return frm
     End Function
 
+    ''' <summary>Presses a key on a control, as the keyboard does (KeyDown).</summary>
+    Public Sub Tasto(controllo As Control, tasti As Keys)
+        GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(controllo, {New KeyEventArgs(tasti)})
+    End Sub
+
     Public Sub Chiudi(frm As Form)
         frm.Close()
         frm.Dispose()

@@ -1,10 +1,8 @@
-Imports System.Reflection
-
 ''' <summary>The settings window (Ctrl+Shift+Alt+I) and the update check at the start.</summary>
 Public Class SettingsTests
 
     Private Shared Sub Impostazioni(frm As Scontistica.frmMain, risposta As Action(Of Scontistica.frmImpostazioniServer))
-        Esegui(Sub() GetType(Form).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm, {New KeyEventArgs(Keys.I Or Keys.Control Or Keys.Shift Or Keys.Alt)}),
+        Esegui(Sub() Tasto(frm, Keys.I Or Keys.Control Or Keys.Shift Or Keys.Alt),
                Sub(f)
                    Application.DoEvents()
                    risposta(CType(f, Scontistica.frmImpostazioniServer))
@@ -39,8 +37,7 @@ Public Class SettingsTests
             ' The scan tab follows the new percentage: 10 * 100 / 25.
             Sql("INSERT INTO Insieme (ID, UserIns, DataIns) VALUES (1, 'SCO', '2026-01-01')")
             Sql("INSERT INTO Sconto (ID, IdInsieme, Valore, Stato, DataScadenza, Barcode, UserIns, DataIns) VALUES (1, 1, 10, 0, @p0, 'UNO', 'SCO', '2026-01-01')", Now.AddDays(10))
-            frm.txtNuovoSconto.Text = "UNO"
-            Esegui(Sub() GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.txtNuovoSconto, {New KeyEventArgs(Keys.Enter)}))
+            Esegui(Sub() VoucherTests.Invio(frm, "UNO"))
             Assert.Equal("40", frm.lblImportoMinimo.Text)
         Finally
             File.WriteAllText(config, configOriginale)

@@ -56,8 +56,7 @@ Public Class SyncTests
         Assert.False(File.Exists(Path.Combine(Cartella, "WorkingDir", "IN_Negozi", "NEG01", "Options.xml")))
 
         ' It uses a voucher and exports what it used.
-        frm.txtNuovoSconto.Text = "DUE"
-        Esegui(Sub() GetType(Control).GetMethod("OnKeyDown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(frm.txtNuovoSconto, {New KeyEventArgs(Keys.Enter)}))
+        Esegui(Sub() VoucherTests.Invio(frm, "DUE"))
         Comando(frm, frm.cmdConfermaSconto)
         Messaggi.Clear()
         Comando(frm, frm.btnEsporta)

@@ -3,9 +3,9 @@ Imports System.Reflection
 ''' <summary>Creating, printing, scanning and confirming vouchers from the main window.</summary>
 Public Class VoucherTests
 
-    Private Shared Sub Invio(frm As Scontistica.frmMain, codice As String)
+    Friend Shared Sub Invio(frm As Scontistica.frmMain, codice As String)
         frm.txtNuovoSconto.Text = codice
-        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(frm.txtNuovoSconto, {New KeyEventArgs(Keys.Enter)})
+        Tasto(frm.txtNuovoSconto, Keys.Enter)
     End Sub
 
     Private Shared Sub Buono(id As Integer, barcode As String, valore As Decimal, scadenza As Date, Optional stato As Integer = 0)
