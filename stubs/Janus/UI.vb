@@ -28,6 +28,12 @@ Namespace Janus.Windows.UI.Tab
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
         End Sub
+
+        ''' <summary>A disabled page can't be selected.</summary>
+        Protected Overrides Sub OnSelecting(e As TabControlCancelEventArgs)
+            If e.TabPage IsNot Nothing AndAlso Not e.TabPage.Enabled Then e.Cancel = True
+            MyBase.OnSelecting(e)
+        End Sub
     End Class
 
     Public Class UITabPage

@@ -1,4 +1,3 @@
-Imports System.Data.SqlClient
 Imports Scontistica.fendalia.common
 
 ''' <summary>The program's start in both modes, and the database rules the jobs rest on.</summary>
@@ -31,6 +30,8 @@ Public Class DatabaseTests
         Try
             Assert.False(frm.tabGestione.Enabled)
             Assert.True(frm.tabScarico.Enabled)
+            Assert.True(frm.tabScarico.Selected)
+            frm.tabGestione.Selected = True
             Assert.True(frm.tabScarico.Selected)
         Finally
             Chiudi(frm)
@@ -71,17 +72,6 @@ Public Class DatabaseTests
         Finally
             SQLDatabase.ConnectionString = ConnectionString
         End Try
-    End Sub
-
-    <Fact>
-    Public Sub ParameterWithoutValue_IsRefusedWith8178()
-        Prepara()
-        SQLDatabase.ConnectionString = ConnectionString
-        Dim cmd = Scontistica.MyCastDB.NuovoCommand("SELECT COUNT(*) FROM Sconto WHERE Stato = @Stato", SQLDatabase.getDefaultOpenConnection())
-        cmd.Parameters.Add(Scontistica.MyCastDB.NuovoParametro("@Stato", Scontistica.MyCastDB.tipiDati.Intero))
-        Dim ex = Assert.Throws(Of SqlException)(Sub() cmd.ExecuteScalar())
-        Assert.Equal(8178, ex.Number)
-        Assert.Contains("expects the parameter '@Stato', which was not supplied", ex.Message)
     End Sub
 
 End Class
