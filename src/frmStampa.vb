@@ -1,12 +1,13 @@
 ''' <summary>
-''' Preview of the vouchers of the batches chosen in the main grid: A4 pages with one box per
-''' voucher holding its barcode, value and expiry, ten to a page.
+''' The vouchers of the batches chosen in the main grid, printed on pages with one box per voucher
+''' holding its barcode, value and expiry, ten to a page. The pages come from pdDocumento: the
+''' preview shows them and the Stampa button sends the same document to the printer.
 ''' </summary>
 Public Class frmStampa
 
     Private Const BuoniPerPagina As Integer = 10
-    Private Shared ReadOnly Pagina As New Size(827, 1169)
     Friend lstSconti As New List(Of ScontisticaDataSet.ScontoRow)
+    Private intPrimo As Integer
 
     ''' <summary>
     ''' strListaID is a list of Insieme IDs such as "(4,7)". The vouchers are read with the program's
@@ -26,15 +27,23 @@ Public Class frmStampa
             If lstID.Contains(r.IdInsieme) Then lstSconti.Add(r)
         Next
 
-        pnlPagine.Controls.Clear()
-        For primo As Integer = 0 To lstSconti.Count - 1 Step BuoniPerPagina
-            Dim bmp As New Bitmap(Pagina.Width, Pagina.Height)
-            Using g As Graphics = Graphics.FromImage(bmp)
-                g.Clear(Color.White)
-                DisegnaPagina(g, New Rectangle(60, 60, Pagina.Width - 120, Pagina.Height - 120), primo)
-            End Using
-            pnlPagine.Controls.Add(New PictureBox With {.Image = bmp, .Size = Pagina, .Margin = New Padding(10)})
-        Next
+        ppcAnteprima.InvalidatePreview()
+    End Sub
+
+    Private Sub pdDocumento_BeginPrint(sender As Object, e As System.Drawing.Printing.PrintEventArgs) Handles pdDocumento.BeginPrint
+        intPrimo = 0
+    End Sub
+
+    Private Sub pdDocumento_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles pdDocumento.PrintPage
+        DisegnaPagina(e.Graphics, e.MarginBounds, intPrimo)
+        intPrimo += BuoniPerPagina
+        e.HasMorePages = intPrimo < lstSconti.Count
+    End Sub
+
+    ''' <summary>Mono's preview leaves its own print controller on the document: print to the printer.</summary>
+    Private Sub btnStampa_Click(sender As System.Object, e As System.EventArgs) Handles btnStampa.Click
+        pdDocumento.PrintController = New System.Drawing.Printing.StandardPrintController
+        pdDocumento.Print()
     End Sub
 
     Private Sub DisegnaPagina(ByVal g As Graphics, ByVal area As Rectangle, ByVal primo As Integer)

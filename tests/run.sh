@@ -2,11 +2,13 @@
 # Builds the program and its tests, starts what the tests talk to (the SQL Server stand-in on port
 # 14331, the FTP server on port 2122 with the shops NEG01 and NEG02, and an HTTP server on port 80
 # for the update check, whose host names in the main window, updates.example and ping.example, are
-# pointed at this machine in /etc/hosts), runs the tests under a display and stops the servers.
+# pointed at this machine in /etc/hosts, and the PDF printer of tools/printer.sh), runs the tests
+# under a display and stops the servers.
 set -u
 cd "$(dirname "$0")/.."
 dotnet build tests/Scontistica.Tests/Scontistica.Tests.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
 dotnet build stubs/SqlServer/SqlServer.vbproj -nologo -v q -clp:ErrorsOnly || exit 1
+source tools/printer.sh
 work=$(mktemp -d)
 dotnet stubs/SqlServer/bin/Debug/net10.0/SqlServerStandIn.dll 14331 "$work/db" src/Database/Scontistica.sql > "$work/sql.log" 2>&1 &
 sql=$!

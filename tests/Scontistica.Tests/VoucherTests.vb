@@ -71,26 +71,39 @@ Public Class VoucherTests
     End Sub
 
     <Fact>
-    Public Sub J4_Stampa_PreviewsTheVouchersOfTheSelectedBatches()
+    Public Sub J4_Stampa_PrintsTheVouchersOfTheSelectedBatches()
         Prepara()
-        Buono(1, "A1", 10, Now.AddDays(30))
-        Sql("INSERT INTO Insieme (ID, Note, UserIns, DataIns) VALUES (2, 'Tot: 2', 'SCO', '2026-01-01'), (3, 'Tot: 1', 'SCO', '2026-01-01')")
-        Sql("INSERT INTO Sconto (ID, IdInsieme, Valore, Stato, DataScadenza, Barcode, UserIns, DataIns) VALUES (2, 2, 5, 0, '2026-12-31', 'B2', 'SCO', '2026-01-01'), (3, 2, 5, 0, '2026-12-31', 'B3', 'SCO', '2026-01-01'), (4, 3, 7, 0, '2026-12-31', 'C4', 'SCO', '2026-01-01')")
+        ' Batches 1 and 2 hold 12 vouchers (two pages), batch 3 another 9.
+        For id As Integer = 1 To 21
+            Dim insieme As Integer = If(id <= 2, 1, If(id <= 12, 2, 3))
+            If id = 1 OrElse id = 3 OrElse id = 13 Then Sql("INSERT INTO Insieme (ID, Note, UserIns, DataIns) VALUES (@p0, 'Tot', 'SCO', '2026-01-01')", insieme)
+            Sql("INSERT INTO Sconto (ID, IdInsieme, Valore, Stato, DataScadenza, Barcode, UserIns, DataIns) VALUES (@p0, @p1, 5, 0, '2026-12-31', @p2, 'SCO', '2026-01-01')", id, insieme, "B" & id)
+        Next
         Dim frm = ApriMain()
         Try
             Dim stampati As New List(Of String)
+            Dim pagine As Integer = -1
             Dim apri = Sub() Esegui(Sub() frm.btnStampa.PerformClick(),
                                     Sub(f)
-                                        stampati.AddRange(CType(f, Scontistica.frmStampa).lstSconti.Select(Function(r) r.Barcode))
-                                        f.Close()
+                                        Try
+                                            Dim stampa = CType(f, Scontistica.frmStampa)
+                                            Dim anteprima As New Drawing.Printing.PreviewPrintController
+                                            stampa.pdDocumento.PrintController = anteprima
+                                            stampa.pdDocumento.Print()
+                                            pagine = anteprima.GetPreviewPageInfo().Length
+                                            stampati.AddRange(stampa.lstSconti.Select(Function(r) r.Barcode))
+                                        Finally
+                                            f.Close()
+                                        End Try
                                     End Sub)
             frm.grdGriglia.ClearSelection()
             apri()
-            Assert.Empty(stampati)
+            Assert.Equal(-1, pagine)
             frm.grdGriglia.Rows(0).Selected = True
             frm.grdGriglia.Rows(1).Selected = True
             apri()
-            Assert.Equal({"A1", "B2", "B3"}, stampati.OrderBy(Function(s) s).ToArray())
+            Assert.Equal(2, pagine)
+            Assert.Equal(Enumerable.Range(1, 12).Select(Function(i) "B" & i).OrderBy(Function(b) b), stampati.OrderBy(Function(b) b))
         Finally
             Chiudi(frm)
         End Try
