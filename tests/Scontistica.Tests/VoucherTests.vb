@@ -74,9 +74,9 @@ Public Class VoucherTests
     Public Sub J4_Stampa_PrintsTheVouchersOfTheSelectedBatches()
         Prepara()
         ' Batches 1 and 2 hold 12 vouchers (two pages), batch 3 another 9.
+        Sql("INSERT INTO Insieme (ID, Note, UserIns, DataIns) VALUES (1, 'Tot', 'SCO', '2026-01-01'), (2, 'Tot', 'SCO', '2026-01-01'), (3, 'Tot', 'SCO', '2026-01-01')")
         For id As Integer = 1 To 21
             Dim insieme As Integer = If(id <= 2, 1, If(id <= 12, 2, 3))
-            If id = 1 OrElse id = 3 OrElse id = 13 Then Sql("INSERT INTO Insieme (ID, Note, UserIns, DataIns) VALUES (@p0, 'Tot', 'SCO', '2026-01-01')", insieme)
             Sql("INSERT INTO Sconto (ID, IdInsieme, Valore, Stato, DataScadenza, Barcode, UserIns, DataIns) VALUES (@p0, @p1, 5, 0, '2026-12-31', @p2, 'SCO', '2026-01-01')", id, insieme, "B" & id)
         Next
         Dim frm = ApriMain()
