@@ -24,7 +24,7 @@ for port in 14331 2122 80; do
 done
 export SCONTISTICA_FTP_ROOT="$work/ftp" SCONTISTICA_UPDATE_FOLDER="$work/www/UpdatesFolder/Scontistica"
 cd tests/Scontistica.Tests/bin/Debug
-MONO_IOMAP=all xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Scontistica.Tests.dll -noshadow | tee "$work/out.txt"
+MONO_IOMAP=all timeout 1200 xvfb-run -a -s "-screen 0 1280x1024x24" mono xunit.console.exe Scontistica.Tests.dll -noshadow | tee "$work/out.txt"
 rc=${PIPESTATUS[0]}
 sum=$(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$work/out.txt" | tail -1 | tr -dc '0-9 ')
 set -- $sum

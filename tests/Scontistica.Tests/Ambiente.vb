@@ -46,19 +46,27 @@ Public Module Ambiente
 
     ''' <summary>
     ''' Runs azione; each modal window it opens is answered: a message window is read into Messaggi
-    ''' and closed, any other is handed to risposta (closed when there is none).
+    ''' and closed, any other is handed to risposta (closed when there is none). Once an answer fails,
+    ''' every modal window left is closed, and the failure is thrown when azione ends.
     ''' </summary>
     Public Sub Esegui(azione As Action, Optional risposta As Action(Of Form) = Nothing)
         Dim viste As New HashSet(Of Form)
+        Dim errore As Exception = Nothing
         Using t As New Timer With {.Interval = 50}
             AddHandler t.Tick, Sub()
                                    For Each f As Form In Application.OpenForms.Cast(Of Form).ToList()
-                                       If f.Modal AndAlso f.Visible AndAlso viste.Add(f) Then
+                                       If f.Modal AndAlso f.Visible AndAlso (viste.Add(f) OrElse errore IsNot Nothing) Then
                                            If TypeOf f Is Scontistica.frmMsgBox Then
                                                Messaggi.Add(CType(f, Scontistica.frmMsgBox).lblMessaggio.Text)
                                                f.BeginInvoke(New Action(AddressOf f.Close))
-                                           ElseIf risposta IsNot Nothing Then
-                                               f.BeginInvoke(New Action(Sub() risposta(f)))
+                                           ElseIf risposta IsNot Nothing AndAlso errore Is Nothing Then
+                                               f.BeginInvoke(New Action(Sub()
+                                                                            Try
+                                                                                risposta(f)
+                                                                            Catch ex As Exception
+                                                                                If errore Is Nothing Then errore = ex
+                                                                            End Try
+                                                                        End Sub))
                                            Else
                                                f.BeginInvoke(New Action(AddressOf f.Close))
                                            End If
@@ -68,6 +76,7 @@ Public Module Ambiente
             t.Start()
             azione()
         End Using
+        If errore IsNot Nothing Then Throw New Exception("A modal window's answer failed", errore)
     End Sub
 
     ''' <summary>The main window as the program starts it (a new one), loaded and shown.</summary>
