@@ -20,8 +20,8 @@ Module MSDTC
             '' AllowOnlySecureRpcCalls
             Dim RestartService As Boolean = False
             Dim iAllowOnlySecureRpcCalls As Integer = MSDTCKeyRead.GetValue("AllowOnlySecureRpcCalls", 0)
-            If iAllowOnlySecureRpcCalls = 1 Then
-                MSDTCKeyWrite.SetValue("AllowOnlySecureRpcCalls", 0)
+            If iAllowOnlySecureRpcCalls = 0 Then
+                MSDTCKeyWrite.SetValue("AllowOnlySecureRpcCalls", 1)
                 RestartService = True
             End If
 
@@ -34,8 +34,8 @@ Module MSDTC
 
             '' TurnOffRpcSecurity
             Dim iTurnOffRpcSecurity As Integer = MSDTCKeyRead.GetValue("TurnOffRpcSecurity", 0)
-            If iTurnOffRpcSecurity = 0 Then
-                MSDTCKeyWrite.SetValue("TurnOffRpcSecurity", 1)
+            If iTurnOffRpcSecurity = 1 Then
+                MSDTCKeyWrite.SetValue("TurnOffRpcSecurity", 0)
                 RestartService = True
             End If
 
@@ -84,8 +84,8 @@ Module MSDTC
                             "Impossibile collegarsi al supporto dati.", frmMsgBox.tipoFinestra.Ok, frmMsgBox.defaultposition.Si, Nothing, Nothing)
             MyLog.SystemError("MSDTC ", "Errore nella scrittura del registro!", ex)
         Finally
-            MSDTCKeyRead.Close()
-            MSDTCKeyWrite.Close()
+            If MSDTCKeyRead IsNot Nothing Then MSDTCKeyRead.Close()
+            If MSDTCKeyWrite IsNot Nothing Then MSDTCKeyWrite.Close()
         End Try
     End Sub
 
@@ -95,20 +95,21 @@ Module MSDTC
     ''' <remarks></remarks>
     Private Sub RestartMSDTCService()
         Try
-            Dim MSDTCService As ServiceController = New ServiceController("MSDTC")
-            If MSDTCService.Status = ServiceControllerStatus.Running Then
-                If MSDTCService.CanStop Then
-                    MSDTCService.Stop()
-                    MSDTCService.WaitForStatus(ServiceControllerStatus.Stopped)
+            Using MSDTCService As ServiceController = New ServiceController("MSDTC")
+                If MSDTCService.Status = ServiceControllerStatus.Running Then
+                    If MSDTCService.CanStop Then
+                        MSDTCService.Stop()
+                        MSDTCService.WaitForStatus(ServiceControllerStatus.Stopped)
 
+                        MSDTCService.Start()
+                        MSDTCService.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(3))
+
+                    End If
+                ElseIf MSDTCService.Status = ServiceControllerStatus.Stopped Then
                     MSDTCService.Start()
                     MSDTCService.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(3))
-
                 End If
-            ElseIf MSDTCService.Status = ServiceControllerStatus.Stopped Then
-                MSDTCService.Start()
-                MSDTCService.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(3))
-            End If
+            End Using
         Catch ex As Exception
             MyLog.SystemError("MSDTC ", "Error Restarting MSDTC Service", ex)
         End Try
@@ -120,11 +121,12 @@ Module MSDTC
     ''' <remarks></remarks>
     Private Sub RunMSDTCService()
         Try
-            Dim MSDTCService As ServiceController = New ServiceController("MSDTC")
-            If MSDTCService.Status <> ServiceControllerStatus.Running Then
-                MSDTCService.Start()
-                MSDTCService.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(3))
-            End If
+            Using MSDTCService As ServiceController = New ServiceController("MSDTC")
+                If MSDTCService.Status <> ServiceControllerStatus.Running Then
+                    MSDTCService.Start()
+                    MSDTCService.WaitForStatus(ServiceControllerStatus.Running, TimeSpan.FromSeconds(3))
+                End If
+            End Using
         Catch ex As Exception
             MyLog.SystemError("MSDTC ", "Errore nell'avvio MSDTC Service", ex)
         End Try

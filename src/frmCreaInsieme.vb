@@ -10,7 +10,10 @@ Public Class frmCreaInsieme
     End Sub
 
     Private Sub Init()
-        If DateDiff(DateInterval.Day, New DateTime(Now.Year, 6, 30), Now) > -10 Then
+        If DateDiff(DateInterval.Day, New DateTime(Now.Year, 12, 31), Now) > -10 Then
+            'data di scadenza a giugno dell'anno dopo
+            dtaDataScadenza.Value = New DateTime(Now.Year + 1, 6, 30)
+        ElseIf DateDiff(DateInterval.Day, New DateTime(Now.Year, 6, 30), Now) > -10 Then
             'data di scadenza a dicembre
             dtaDataScadenza.Value = New DateTime(Now.Year, 12, 31)
         Else

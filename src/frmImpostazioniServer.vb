@@ -28,9 +28,8 @@ Public Class frmImpostazioniServer
             ' while loading.
             doc.XmlResolver = Nothing
 
-            ' The relative path is resolved against the current working directory, which may
-            ' differ from the executable's folder.
-            doc.Load(".\Scontistica.exe.config")
+            ' The program's own configuration file, next to the executable.
+            doc.Load(Application.StartupPath & "\Scontistica.exe.config")
 
             Dim nodoCnn As Xml.XmlNode = doc.SelectSingleNode("configuration/connectionStrings/add[@name='Scontistica.My.MySettings.ConnectionString']")
             If (nodoCnn Is Nothing) Then
@@ -58,10 +57,16 @@ Public Class frmImpostazioniServer
 
 
         Try
+            ' Every value is read and converted before anything is saved, so a bad value (no
+            ' mode selected, a days or percentage value that is not a number) saves nothing.
+            Dim strModalita As String = cmbModalita.SelectedValue.ToString
+            Dim intGiorniSync As Integer = CInt(txtGiorniSyncCS.Text)
+            Dim intPercentualeSconto As Integer = CInt(txtPercentualeSconto.Text)
+
             Dim doc As New Xml.XmlDocument()
             doc.XmlResolver = Nothing
 
-            doc.Load(".\Scontistica.exe.config")
+            doc.Load(Application.StartupPath & "\Scontistica.exe.config")
 
             Dim nodoCnn As Xml.XmlNode = doc.SelectSingleNode("configuration/connectionStrings/add[@name='Scontistica.My.MySettings.ConnectionString']")
             If (nodoCnn Is Nothing) Then
@@ -69,21 +74,16 @@ Public Class frmImpostazioniServer
             Else
                 nodoCnn.Attributes("connectionString").Value = txtCnnPrincipale.Text
 
-                ' The config file is written before the other settings, so a later failure leaves
-                ' the new connection string saved.
-                doc.Save(".\Scontistica.exe.config")
+                doc.Save(Application.StartupPath & "\Scontistica.exe.config")
             End If
 
-            ' With nothing selected, SelectedValue is Nothing and ToString throws.
-            Manager.CFGManager.Modalita = cmbModalita.SelectedValue.ToString
+            Manager.CFGManager.Modalita = strModalita
             Manager.CFGManager.IDNegozio = txtIDNegozio.Text
             Manager.CFGManager.FilesSrcPath = txtFilesSRCPath.Text
             Manager.CFGManager.FTPPath = txtFTPPath.Text
             Manager.CFGManager.FTPPassword = txtFTPPassword.Text
-            ' CInt throws on empty or non-numeric text; the days value is stored before the
-            ' percentage is converted.
-            Manager.CFGManager.GiorniDiSincronizzazione = CInt(txtGiorniSyncCS.Text)
-            Manager.CFGManager.PercentualeSconto = CInt(txtPercentualeSconto.Text)
+            Manager.CFGManager.GiorniDiSincronizzazione = intGiorniSync
+            Manager.CFGManager.PercentualeSconto = intPercentualeSconto
 
             frmMsgBox.MostraMessaggio("Impostazioni salvate con successo!", frmMsgBox.tipoFinestra.Ok, frmMsgBox.defaultposition.Si, Nothing, Nothing)
             Me.Close()

@@ -648,9 +648,10 @@ Public Class frmMain
             Try
                 Using conn As DbConnection = fendalia.common.SQLDatabase.getNewOpenConnection
                     For Each dr As DataRow In dataSconti.Rows
-                        ' Insert errors are swallowed row by row. While trans is still False, a
-                        ' row whose insert failed and has Stato 1 falls through to the update.
-                        ' Only a failed update aborts the import.
+                        ' Insert errors are swallowed row by row. A row whose insert failed (or
+                        ' was skipped) and has Stato 1 falls through to the update. Only a failed
+                        ' update aborts the import.
+                        trans = False
                         Try
                             If Not CFGManager.Modalita.ToUpper = "SERVER" Then
 
@@ -967,6 +968,8 @@ Public Class frmMain
                 End Using
             Catch ex As Exception
                 frmMsgBox.MostraMessaggio("Errore in importazione scontistica!", frmMsgBox.tipoFinestra.Ok, frmMsgBox.defaultposition.Si)
+                ' The scope is left without Complete and the list stays, to be confirmed again.
+                Return
             End Try
 
             tc.Complete()
@@ -1013,6 +1016,9 @@ Public Class frmMain
     End Sub
 
     Private Sub Timer1_Tick(sender As Object, e As System.EventArgs) Handles Timer1.Tick
+        ' Stopped while it runs: an import or export that lasts past the next tick (DoEvents)
+        ' does not start another one inside it.
+        Timer1.Stop()
         Try
 
             ' Timer1 ticks every 60000 ms and "mm" is the minute of the hour. The server runs at
@@ -1052,6 +1058,8 @@ Public Class frmMain
 
         Catch ex As Exception
             MyLog.SystemError("Aggiornamento Automatico", "Errore nell'aggiornamento", ex)
+        Finally
+            Timer1.Start()
         End Try
     End Sub
 

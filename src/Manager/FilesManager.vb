@@ -572,7 +572,7 @@ Namespace Manager
                     TipoLocale = TipoFile.Negozio
                 ElseIf Path.GetFileNameWithoutExtension(NomeFile).ToLower = "ordini" Then
                     TipoLocale = TipoFile.Ordine
-                ElseIf Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "pl" Or Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "ls" Then
+                ElseIf Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("pl") Or Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ls") Then
                     TipoLocale = TipoFile.PackingList
                 ElseIf Path.GetFileNameWithoutExtension(NomeFile).ToLower = "tabelle" Then
                     TipoLocale = TipoFile.Tabella
@@ -627,8 +627,8 @@ Namespace Manager
             For Each Cartella As String In cartelle
                 i = 0
                 Application.DoEvents()
-                If Cartella.StartsWith(tmpName) Then
-                    Directory.Delete(Cartella)
+                If Path.GetFileName(Cartella).StartsWith(tmpName) Then
+                    Directory.Delete(Cartella, True)
                     Threading.Thread.Sleep(50)
                     i += 1
                     RaiseEvent OperazioneInCorso(i, Cartella.Length)
@@ -642,8 +642,7 @@ Namespace Manager
             'SPOSTARE IL FILE UNICAMENTE SE TI RIENTRA NELLO STESSO TIPO!
             Try
                 ' Same name rules as spostaFile. Inventario has no case, so the function returns
-                ' False for it. For PackingList, a base name shorter than two characters makes
-                ' Substring throw.
+                ' False for it.
                 Select Case Tipo
                     Case TipoFile.Negozio
                         If Path.GetFileNameWithoutExtension(NomeFile).ToLower = "negozi" Then
@@ -658,7 +657,7 @@ Namespace Manager
                             Return False
                         End If
                     Case TipoFile.PackingList
-                        If Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "pl" Or Path.GetFileNameWithoutExtension(NomeFile).Substring(0, 2).ToLower = "ls" Then
+                        If Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("pl") Or Path.GetFileNameWithoutExtension(NomeFile).ToLower.StartsWith("ls") Then
                             Return True
                         Else
                             Return False
@@ -1061,11 +1060,12 @@ Namespace Manager
                                 isExist = False
                             End If
 
-                            ' Deletes the whole temp IN_Negozi folder, including the downloaded
-                            ' zip and its extraction.
+                            ' Empties the temp IN_Negozi folder, the downloaded zip and its
+                            ' extraction, which the next file is downloaded into.
                             If Directory.Exists(tmpPath) Then
                                 Directory.Delete(tmpPath, True)
                             End If
+                            Directory.CreateDirectory(tmpPath)
                         ElseIf Path.GetFileName(tmpFileName) = "Options.xml" Then
                             'non devo effettuare l'esportazione ridotta
                             isExist = False

@@ -461,7 +461,7 @@ Namespace Manager
                 ris = count
 
             Catch ex As Exception
-                ris = 0
+                Throw New Exception("Eccezione nel controllo dei movimenti del Negozio " & CodiceNegozio, ex)
             End Try
             Return ris
 
@@ -476,20 +476,25 @@ Namespace Manager
             Try
 
                 Using oConnessione As DbConnection = SQLDatabase.getNewOpenConnection()
+                    ' One transaction for the four deletes: a failure rolls back the ones done.
+                    Dim Transazione As DbTransaction = oConnessione.BeginTransaction()
 
                     Me.cmdCancellaOperatori.Connection = oConnessione
+                    Me.cmdCancellaOperatori.Transaction = Transazione
                     Me.cmdCancellaOperatori.Parameters("@IDNegozio").Value = Negozio.CodiceNegozio
                     Me.cmdCancellaOperatori.Connection = oConnessione
 
                     Me.cmdCancellaOperatori.ExecuteNonQuery()
 
                     Me.cmdCancellaMarchi.Connection = oConnessione
+                    Me.cmdCancellaMarchi.Transaction = Transazione
                     Me.cmdCancellaMarchi.Parameters("@IDNegozio").Value = Negozio.CodiceNegozio
                     Me.cmdCancellaMarchi.Connection = oConnessione
 
                     Me.cmdCancellaMarchi.ExecuteNonQuery()
 
                     Me.cmdCancellaGiacenze.Connection = oConnessione
+                    Me.cmdCancellaGiacenze.Transaction = Transazione
                     Me.cmdCancellaGiacenze.Parameters("@IDNegozio").Value = Negozio.CodiceNegozio
                     Me.cmdCancellaGiacenze.Connection = oConnessione
 
@@ -497,10 +502,12 @@ Namespace Manager
 
 
                     Me.cmdCancella.Connection = oConnessione
+                    Me.cmdCancella.Transaction = Transazione
                     Me.cmdCancella.Parameters("@IDNegozio").Value = Negozio.CodiceNegozio
                     Me.cmdCancella.Connection = oConnessione
 
                     ris = Me.cmdCancella.ExecuteNonQuery()
+                    Transazione.Commit()
                 End Using
             Catch ex As Exception
                 Throw New Exception("Eccezione nella cancellazione del Negozio " & Negozio.CodiceNegozio, ex)
@@ -595,6 +602,7 @@ Namespace Manager
                     Transaction.Complete()
                 End Using
             Catch ex As Exception
+                Throw New Exception("Eccezione nell'associazione del marchio " & Codice & " al Negozio " & IDNegozio, ex)
             End Try
 
         End Sub

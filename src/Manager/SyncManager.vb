@@ -113,7 +113,7 @@ Public Class SyncManager
                 ' The comparison is case-sensitive, and any value other than "SERVER" takes the
                 ' client path.
                 If CFGManager.Modalita = "SERVER" Then
-                    RaiseEvent SalvataggioInCorso(0, 14)
+                    RaiseEvent SalvataggioInCorso(0, 6)
                     dtaInizioOperazione = Now
                     Call expOptions()
                     RaiseEvent SalvataggioInCorso(1, 6)

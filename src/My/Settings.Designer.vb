@@ -46,8 +46,7 @@ Namespace My
         
         <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
-         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=(local)\SQL2005;Initial Catalog=Scontistica;Persist Security Info=T"& _ 
-            "rue;User ID=sa;Password=PASSWORD_PLACEHOLDER"),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("Data Source=(local)\SQL2005;Initial Catalog=Scontistica;Integrated Security=True"),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.ConnectionString)>  _
         Public ReadOnly Property ConnectionString() As String
             Get

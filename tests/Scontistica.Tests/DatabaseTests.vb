@@ -39,6 +39,18 @@ Public Class DatabaseTests
     End Sub
 
     <Fact>
+    Public Sub J1_DatabaseDownAtStart_ItsConnectionIsOpenedAgain()
+        Prepara()
+        Try
+            Assert.ThrowsAny(Of Exception)(Sub() SQLDatabase.ConnectionString = "Data Source=127.0.0.1,14399;Initial Catalog=Scontistica;Connect Timeout=2;Enlist=false")
+            ' No closed connection is kept from the failed start: the next query opens it again.
+            Assert.ThrowsAny(Of Exception)(Function() SQLDatabase.getDefaultOpenConnection())
+        Finally
+            SQLDatabase.ConnectionString = ConnectionString
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Contatore_ReturnsAndStoresTheNextValue_ZeroWhenMissing()
         Prepara()
         SQLDatabase.ConnectionString = ConnectionString

@@ -48,10 +48,14 @@ Public Class SettingsTests
     <Fact>
     Public Sub J10_PercentageNotANumber_ShowsTheErrorAndTheStoredValues_AnnullaSavesNothing()
         Prepara("IDNegozio=NEG01", "PercentualeSconto=30")
+        Dim config As String = Path.Combine(Cartella, "Scontistica.exe.config")
+        Dim configOriginale As String = File.ReadAllText(config)
         Dim frm = ApriMain()
         Try
             Dim dopo As String = Nothing
             Impostazioni(frm, Sub(f)
+                                  f.txtCnnPrincipale.Text = "Data Source=127.0.0.1,14339;Initial Catalog=Altro"
+                                  f.txtGiorniSyncCS.Text = "45"
                                   f.txtPercentualeSconto.Text = "trenta"
                                   f.UiConferma.PerformClick()
                                   dopo = f.txtPercentualeSconto.Text
@@ -60,6 +64,9 @@ Public Class SettingsTests
             Assert.StartsWith("Errore nella scrittura dei parametri: ", Messaggi(0))
             Assert.Equal("30", dopo)
             Assert.Equal(30, Scontistica.Manager.CFGManager.PercentualeSconto)
+            ' Nothing of the form is saved, neither the connection string nor the days.
+            Assert.Equal(configOriginale, File.ReadAllText(config))
+            Assert.Equal(30, Scontistica.Manager.CFGManager.GiorniDiSincronizzazione)
 
             Impostazioni(frm, Sub(f)
                                   f.txtIDNegozio.Text = "NEG09"
@@ -67,6 +74,7 @@ Public Class SettingsTests
                               End Sub)
             Assert.Equal("NEG01", New Scontistica.fendalia.common.XMLFileConfig(FileGenerale).GetSettingDefault("IDNegozio", ""))
         Finally
+            File.WriteAllText(config, configOriginale)
             Chiudi(frm)
         End Try
     End Sub

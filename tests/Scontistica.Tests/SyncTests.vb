@@ -77,6 +77,28 @@ Public Class SyncTests
     End Sub
 
     <Fact>
+    Public Sub J8_ShopImport_MarksUsedAVoucherItAlreadyHas()
+        ' NEG02 used voucher 2; the head office sends it with the new voucher 1 before it.
+        Sito("SERVER")
+        Sede()
+        Sql("UPDATE Sconto SET Stato = 1, IDNegozioUtilizzo = 'NEG02', DataUtilizzo = @p0, DataMod = @p0 WHERE ID = 2", Now)
+        Dim frm = ApriMain()
+        Comando(frm, frm.btnEsporta)
+        Chiudi(frm)
+
+        ' NEG01 has voucher 2 from an earlier import, still unused.
+        Sito("CLIENT", svuotaFtp:=False)
+        Sql("INSERT INTO Insieme (ID, UserIns, DataIns) VALUES (1, 'SCO', @p0)", Now)
+        Sql("INSERT INTO Sconto (ID, IdInsieme, Valore, Stato, DataScadenza, Barcode, UserIns, DataIns) VALUES (2, 1, 20, 0, @p0, 'DUE', 'SCO', @p1)", Now.AddDays(30), Now)
+        frm = ApriMain()
+        Comando(frm, frm.btnImporta)
+        Chiudi(frm)
+        Assert.Equal({"Importazione completata con successo!"}, Messaggi)
+        Assert.Equal(0, CInt(Sql("SELECT Stato FROM Sconto WHERE ID = 1")))
+        Assert.Equal("NEG02", Sql("SELECT IDNegozioUtilizzo FROM Sconto WHERE ID = 2 AND Stato = 1"))
+    End Sub
+
+    <Fact>
     Public Sub J8_NothingOnFtp_AndFtpDown()
         Sito("CLIENT")
         Dim frm = ApriMain()

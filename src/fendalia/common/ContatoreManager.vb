@@ -48,56 +48,60 @@ Public Class ContatoreManager
 
 
 
-        Try
-            ' Serializable holds the read locks until commit, so the row cannot change between
-            ' this SELECT and the UPDATE in the same call. Other database types get only
-            ' ReadCommitted.
-            If TipoDB = tipiDB.SqlServer2005 Then
-                Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.Serializable)
-            Else
-                Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.ReadCommitted)
-            End If
-
-
-            cmdLeggiLngProgressivo.Transaction = Me.TransactionSerializable
-            cmdLeggiLngProgressivo.Connection = cnn
-            cmdLeggiLngProgressivo.Parameters("@IDContatore").Value = NomeTabella
-            rd = cmdLeggiLngProgressivo.ExecuteReader()
-            If rd.Read Then
-                rtn = CLng(rd("NuovoContatore"))
-            Else
-                isError = True
-
-            End If
-            ' The reader has to be closed before the UPDATE can run on the same connection.
-            rd.Close()
-
-            If Not isError Then
-                cmdIncrementaProgressivo.Transaction = Me.TransactionSerializable
-                cmdIncrementaProgressivo.Connection = cnn
-                cmdIncrementaProgressivo.Parameters("@IDContatore").Value = NomeTabella
-                cmdIncrementaProgressivo.ExecuteNonQuery()
-
-            End If
-
-            ' Commit also runs when the row is missing, in which case nothing has been changed.
-            Me.TransactionSerializable.Commit()
-        Catch ex
-            isError = True
+        ' One caller at a time: the commands and the transaction field are shared by every
+        ' caller of the single instance.
+        SyncLock Me
             Try
-                ' A failed rollback is ignored so that the original error is the one that gets
-                ' raised.
-                Me.TransactionSerializable.Rollback()
-            Catch
-            End Try
-            Throw New Exception("Eccezzione nell'incremento del contatore.", ex)
-        Finally
-            If rd IsNot Nothing Then
-                If Not rd.IsClosed Then
-                    rd.Close()
+                ' Serializable holds the read locks until commit, so the row cannot change between
+                ' this SELECT and the UPDATE in the same call. Other database types get only
+                ' ReadCommitted.
+                If TipoDB = tipiDB.SqlServer2005 Then
+                    Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.Serializable)
+                Else
+                    Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.ReadCommitted)
                 End If
-            End If
-        End Try
+
+
+                cmdLeggiLngProgressivo.Transaction = Me.TransactionSerializable
+                cmdLeggiLngProgressivo.Connection = cnn
+                cmdLeggiLngProgressivo.Parameters("@IDContatore").Value = NomeTabella
+                rd = cmdLeggiLngProgressivo.ExecuteReader()
+                If rd.Read Then
+                    rtn = CLng(rd("NuovoContatore"))
+                Else
+                    isError = True
+
+                End If
+                ' The reader has to be closed before the UPDATE can run on the same connection.
+                rd.Close()
+
+                If Not isError Then
+                    cmdIncrementaProgressivo.Transaction = Me.TransactionSerializable
+                    cmdIncrementaProgressivo.Connection = cnn
+                    cmdIncrementaProgressivo.Parameters("@IDContatore").Value = NomeTabella
+                    cmdIncrementaProgressivo.ExecuteNonQuery()
+
+                End If
+
+                ' Commit also runs when the row is missing, in which case nothing has been changed.
+                Me.TransactionSerializable.Commit()
+            Catch ex
+                isError = True
+                Try
+                    ' A failed rollback is ignored so that the original error is the one that gets
+                    ' raised.
+                    Me.TransactionSerializable.Rollback()
+                Catch
+                End Try
+                Throw New Exception("Eccezzione nell'incremento del contatore.", ex)
+            Finally
+                If rd IsNot Nothing Then
+                    If Not rd.IsClosed Then
+                        rd.Close()
+                    End If
+                End If
+            End Try
+        End SyncLock
 
 
         ' This is reached only without an exception, so it covers only the missing-row case.
@@ -119,47 +123,51 @@ Public Class ContatoreManager
         Dim ex As Exception
         Dim rd As System.Data.Common.DbDataReader = Nothing
 
-        Try
-            If TipoDB = tipiDB.SqlServer2005 Then
-                Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.Serializable)
-            Else
-                Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.ReadCommitted)
-            End If
-            cmdLeggiStrProgressivo.Transaction = Me.TransactionSerializable
-            cmdLeggiStrProgressivo.Connection = cnn
-            cmdLeggiStrProgressivo.Parameters("@IDContatore").Value = NomeTabella
-            rd = cmdLeggiStrProgressivo.ExecuteReader()
-            If rd.Read Then
-                ' A NULL Prefisso or Suffisso makes CStr throw, which rolls back the increment and
-                ' raises the wrapped exception.
-                rtnPrefisso = CStr(rd("Prefisso"))
-                rtnProgr = CStr(rd("Valore"))
-                rtnSuffisso = CStr(rd("Suffisso"))
-            Else
-                rtnProgr = Nothing
-            End If
-            rd.Close()
-            If rtnProgr IsNot Nothing Then
-                cmdIncrementaProgressivo.Transaction = Me.TransactionSerializable
-                cmdIncrementaProgressivo.Connection = cnn
-                cmdIncrementaProgressivo.Parameters("@IDContatore").Value = NomeTabella
-                cmdIncrementaProgressivo.ExecuteNonQuery()
-            End If
-            Me.TransactionSerializable.Commit()
-        Catch ex
-            rtnProgr = Nothing
+        ' One caller at a time: the commands and the transaction field are shared by every
+        ' caller of the single instance.
+        SyncLock Me
             Try
-                Me.TransactionSerializable.Rollback()
-            Catch
-            End Try
-            Throw New Exception("Eccezzione nell'incremento del contatore.", ex)
-        Finally
-            If rd IsNot Nothing Then
-                If Not rd.IsClosed Then
-                    rd.Close()
+                If TipoDB = tipiDB.SqlServer2005 Then
+                    Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.Serializable)
+                Else
+                    Me.TransactionSerializable = cnn.BeginTransaction(IsolationLevel.ReadCommitted)
                 End If
-            End If
-        End Try
+                cmdLeggiStrProgressivo.Transaction = Me.TransactionSerializable
+                cmdLeggiStrProgressivo.Connection = cnn
+                cmdLeggiStrProgressivo.Parameters("@IDContatore").Value = NomeTabella
+                rd = cmdLeggiStrProgressivo.ExecuteReader()
+                If rd.Read Then
+                    ' A NULL Prefisso or Suffisso makes CStr throw, which rolls back the increment and
+                    ' raises the wrapped exception.
+                    rtnPrefisso = CStr(rd("Prefisso"))
+                    rtnProgr = CStr(rd("Valore"))
+                    rtnSuffisso = CStr(rd("Suffisso"))
+                Else
+                    rtnProgr = Nothing
+                End If
+                rd.Close()
+                If rtnProgr IsNot Nothing Then
+                    cmdIncrementaProgressivo.Transaction = Me.TransactionSerializable
+                    cmdIncrementaProgressivo.Connection = cnn
+                    cmdIncrementaProgressivo.Parameters("@IDContatore").Value = NomeTabella
+                    cmdIncrementaProgressivo.ExecuteNonQuery()
+                End If
+                Me.TransactionSerializable.Commit()
+            Catch ex
+                rtnProgr = Nothing
+                Try
+                    Me.TransactionSerializable.Rollback()
+                Catch
+                End Try
+                Throw New Exception("Eccezzione nell'incremento del contatore.", ex)
+            Finally
+                If rd IsNot Nothing Then
+                    If Not rd.IsClosed Then
+                        rd.Close()
+                    End If
+                End If
+            End Try
+        End SyncLock
 
         If rtnProgr Is Nothing Then
             Return Nothing

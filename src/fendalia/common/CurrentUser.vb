@@ -79,7 +79,10 @@ Public Class CurrentUser
     Private Sub New(ByVal Nome As String, ByVal Password As String)
         'Costruttore privato: può accedere solo il metodo statico.
         initCmd()
-        If Nome.ToLower = "assistenza" And Password = "PASSWORD_PLACEHOLDER" Then
+        ' The support user's password is the PasswordAssistenza setting of the program's
+        ' configuration file; without it there is no support user.
+        Dim PasswordAssistenza As String = System.Configuration.ConfigurationManager.AppSettings("PasswordAssistenza")
+        If Nome.ToLower = "assistenza" And Not String.IsNullOrEmpty(PasswordAssistenza) And Password = PasswordAssistenza Then
             mNome = "Assistenza"
             mDescrizione = "Utente Assistenza."
             mAutorizzato = True

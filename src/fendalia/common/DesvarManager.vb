@@ -82,7 +82,18 @@ Namespace fendalia.common
                         'uso il comando Update nel caso di errore probabliemnte il record è gia esistente e percio lo devo solo modificare
                         cmdAggiorna.Connection = mydbconnection
                         cmdAggiorna.Parameters("@Descrizione").Value = DesVar.Descrizione
-                        cmdAggiorna.Parameters("@Sequenza").Value = DesVar.Sequenza
+                        If DesVar.Sequenza <> -99 Then
+                            cmdAggiorna.Parameters("@Sequenza").Value = DesVar.Sequenza
+                        Else
+                            ' -99 (three-argument DesVar): an entry already saved keeps its
+                            ' Sequenza.
+                            cmdLeggiChiaveCodice.Connection = mydbconnection
+                            cmdLeggiChiaveCodice.Parameters("@Chiave").Value = DesVar.Chiave
+                            cmdLeggiChiaveCodice.Parameters("@Codice").Value = DesVar.Codice
+                            Using dr As DbDataReader = cmdLeggiChiaveCodice.ExecuteReader()
+                                cmdAggiorna.Parameters("@Sequenza").Value = If(dr.Read(), dr("Sequenza"), DesVar.Sequenza)
+                            End Using
+                        End If
                         cmdAggiorna.Parameters("@UserMod").Value = CurrentUser.GetInstance().Nome
                         cmdAggiorna.Parameters("@DataMod").Value = Now
                         cmdAggiorna.Parameters("@Chiave").Value = DesVar.Chiave

@@ -78,7 +78,7 @@ Public Class GesCfgParam
                 End If
                 ParteIntera = Left(testo, Len(testo) - ndec)
                 If IsNumeric(ParteIntera) And IsNumeric(ParteDecimale) Then
-                    ris = CDec(ParteIntera) + CDec(ParteDecimale) / (10 ^ ndec)
+                    ris = CDec(ParteIntera & ParteDecimale) / (10 ^ ndec)
                     Return ris
                 Else
                     Return 0

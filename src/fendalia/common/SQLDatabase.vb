@@ -42,13 +42,15 @@ Public Class SQLDatabase
     Private Shared Sub InitgConn()
         CloseConnection()
         If gConnString <> "" Then
+            ' Kept only once open, so a connection that failed to open is tried again next time.
+            Dim cnn As DbConnection
             If MyCastDB.TipoDB = MyCastDB.tipiDB.SqlServer2005 Then
-                gConn = New SqlConnection(gConnString)
-                gConn.Open()
+                cnn = New SqlConnection(gConnString)
             Else
-                gConn = New OleDbConnection(gConnString)
-                gConn.Open()
+                cnn = New OleDbConnection(gConnString)
             End If
+            cnn.Open()
+            gConn = cnn
         Else
             Throw New Exception("Stringa di connessione sbagliata!")
         End If

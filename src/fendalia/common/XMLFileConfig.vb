@@ -83,6 +83,9 @@ Public Class XMLFileConfig
         Dim xNode As XmlNode
 
         xNode = _Doc.SelectSingleNode("configuration/" & StrNode & "/add[@key='" & StrKey & "']")
+        If xNode Is Nothing Then
+            Throw New Exception("Impostazione " & StrKey & " mancante nella sezione " & StrNode)
+        End If
         xNode.Attributes("value").Value = StrValue
         _Doc.Save(_StrFile)
 
