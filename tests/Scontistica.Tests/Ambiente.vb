@@ -13,6 +13,8 @@ Public Module Ambiente
     Public ReadOnly FileGenerale As String = Path.Combine(Cartella, "ConfigurationFiles", "Generale.xml")
     Private ReadOnly GeneraleOriginale As String = File.ReadAllText(Path.Combine(Cartella, "GeneraleOriginale.xml"))
     Public ReadOnly ConnectionString As String = ConfigurationManager.ConnectionStrings("Scontistica.My.MySettings.ConnectionString").ConnectionString
+    ''' <summary>A database that does not answer: nothing listens on its port.</summary>
+    Public Const DatabaseSpento As String = "Data Source=127.0.0.1,14399;Initial Catalog=Scontistica;Connect Timeout=2;Enlist=false"
 
     ''' <summary>The texts of the message windows closed by Esegui.</summary>
     Public ReadOnly Messaggi As New List(Of String)

@@ -42,7 +42,7 @@ Public Class DatabaseTests
     Public Sub J1_DatabaseDownAtStart_ItsConnectionIsOpenedAgain()
         Prepara()
         Try
-            Assert.ThrowsAny(Of Exception)(Sub() SQLDatabase.ConnectionString = "Data Source=127.0.0.1,14399;Initial Catalog=Scontistica;Connect Timeout=2;Enlist=false")
+            Assert.ThrowsAny(Of Exception)(Sub() SQLDatabase.ConnectionString = DatabaseSpento)
             ' No closed connection is kept from the failed start: the next query opens it again.
             Assert.ThrowsAny(Of Exception)(Function() SQLDatabase.getDefaultOpenConnection())
         Finally

@@ -138,6 +138,29 @@ Public Class VoucherTests
     End Sub
 
     <Fact>
+    Public Sub J6_DatabaseDown_ConfirmShowsTheErrorAndKeepsTheList()
+        Prepara("Modalita=CLIENT", "IDNegozio=NEG01")
+        Buono(1, "UNO", 10, Now.AddDays(1))
+        Dim frm = ApriMain()
+        Try
+            Esegui(Sub() Invio(frm, "UNO"))
+            Assert.ThrowsAny(Of Exception)(Sub() Scontistica.fendalia.common.SQLDatabase.ConnectionString = DatabaseSpento)
+            Esegui(Sub() frm.cmdConfermaSconto.PerformClick())
+            Assert.Equal({"Errore in importazione scontistica!"}, Messaggi)
+            Assert.Equal(1, frm.grdBuoni.Rows.Count)
+
+            ' Once the database answers again, the same list is confirmed.
+            Scontistica.fendalia.common.SQLDatabase.ConnectionString = ConnectionString
+            Esegui(Sub() frm.cmdConfermaSconto.PerformClick())
+            Assert.Equal(0, frm.grdBuoni.Rows.Count)
+            Assert.Equal(1, CInt(Sql("SELECT Stato FROM Sconto WHERE ID = 1")))
+        Finally
+            Scontistica.fendalia.common.SQLDatabase.ConnectionString = ConnectionString
+            Chiudi(frm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub J5_ScanRefusesExpiredRepeatedAndUnknownCodes()
         Prepara("Modalita=CLIENT", "IDNegozio=NEG01")
         Buono(1, "OGGI", 10, Now.Date)
