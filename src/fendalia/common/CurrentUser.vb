@@ -131,12 +131,11 @@ Public Class CurrentUser
     End Sub
 
     Public Sub Nuovo(ByVal Nome As String, ByVal Password As String, ByVal Descrizione As String, ByVal Tipo As TipoUtente, Optional ByVal IDNegozio As String = Nothing)
-        Dim NuovaPassword As String = Password
-        NuovaPassword = Encrypt(Password)
+        Dim PasswordCifrata As String = Encrypt(Password)
         Using cn As DbConnection = SQLDatabase.getNewOpenConnection()
             cmdNuovo.Connection = cn
             cmdNuovo.Parameters("@Nome").Value = Nome
-            cmdNuovo.Parameters("@Password").Value = NuovaPassword
+            cmdNuovo.Parameters("@Password").Value = PasswordCifrata
             cmdNuovo.Parameters("@Descrizione").Value = Descrizione
             cmdNuovo.Parameters("@Tipo").Value = Tipo.ToString
             If IDNegozio Is Nothing Then
@@ -159,13 +158,12 @@ Public Class CurrentUser
     End Sub
 
     Public Sub Modifica(ByVal NomeOriginale As String, ByVal NuovoNome As String, ByVal NuovaPassword As String, ByVal NuovaDescrizione As String, ByVal NuovoTipo As TipoUtente, Optional ByVal IDNegozio As String = Nothing)
-        Dim NovaPassword As String = NuovaPassword
-        NovaPassword = Encrypt(NuovaPassword)
+        Dim PasswordCifrata As String = Encrypt(NuovaPassword)
         Using cn As DbConnection = SQLDatabase.getNewOpenConnection()
             cmdAggiorna.Connection = cn
             cmdAggiorna.Parameters("@Nome").Value = NuovoNome
             cmdAggiorna.Parameters("@Descrizione").Value = NuovaDescrizione
-            cmdAggiorna.Parameters("@Password").Value = NovaPassword
+            cmdAggiorna.Parameters("@Password").Value = PasswordCifrata
             cmdAggiorna.Parameters("@Tipo").Value = NuovoTipo.ToString
             If IDNegozio Is Nothing Then
                 cmdAggiorna.Parameters("@IDNegozio").Value = DBNull.Value
@@ -180,12 +178,11 @@ Public Class CurrentUser
     End Sub
 
     Public Sub Accedi(ByVal Nome As String, ByVal Password As String)
-        Dim NuovaPassword As String = Password
-        NuovaPassword = Encrypt(Password)
+        Dim PasswordCifrata As String = Encrypt(Password)
         Using cn As DbConnection = SQLDatabase.getNewOpenConnection()
             cmdAutentifica.Connection = cn
             cmdAutentifica.Parameters("@Nome").Value = Nome
-            cmdAutentifica.Parameters("@Password").Value = NuovaPassword
+            cmdAutentifica.Parameters("@Password").Value = PasswordCifrata
             'L'accesso avviene esclusivamente con le corrette password e username
             Dim Result As Object = cmdAutentifica.ExecuteScalar
             If Result Is Nothing OrElse Result Is Convert.DBNull Then
