@@ -316,7 +316,7 @@ Namespace Manager
             Threading.Thread.Sleep(50)
             ' File.Move does not overwrite. Archiving a file with the same base name twice within
             ' one second throws on the second move.
-            File.Move(nomeFileTabelle, mFilesArchivePath & "Tabelle\" & _
+            File.Move(nomeFileTabelle, mFilesArchivePath & TabelleNameFolder & "\" & _
                       Path.GetFileNameWithoutExtension(nomeFileTabelle) & _
                       TempData & Path.GetExtension(nomeFileTabelle))
             Threading.Thread.Sleep(50)
@@ -334,7 +334,7 @@ Namespace Manager
                 Directory.CreateDirectory(mFilesArchivePath & NegoziNameFolder)
             End If
             Threading.Thread.Sleep(50)
-            File.Move(nomeFileNegozi, mFilesArchivePath & "Negozi\" & _
+            File.Move(nomeFileNegozi, mFilesArchivePath & NegoziNameFolder & "\" & _
                       Path.GetFileNameWithoutExtension(nomeFileNegozi) & _
                       TempData & Path.GetExtension(nomeFileNegozi))
             Threading.Thread.Sleep(50)
@@ -691,24 +691,21 @@ Namespace Manager
                 Try
                     Dim risultato As Boolean = True
 
-                    Dim FTPPath As String
-                    FTPPath = Now.Year & Now.Month & Now.Day & Now.Hour & Now.Minute & Now.Second
-
                     ftp = New FTPclient(Me.mFilesFtpPath, Negozio.CodiceNegozio, Negozio.FTPPassword)
 
                     'cancello i files da FTP
-                    Dim FilessPath As String
+                    Dim FilesPath As String
                     If chiamante = TipoChiamante.Server Then
-                        FilessPath = "/OUT/"
+                        FilesPath = "/OUT/"
                     Else
-                        FilessPath = "/IN/"
+                        FilesPath = "/IN/"
                     End If
 
                     risultato = True
                     For Each f As String In LSTfiles
                         ' A failed delete does not stop the loop. Every file is attempted, and the
                         ' result is False if any one failed.
-                        If Not ftp.FtpDelete(FilessPath & f) Then risultato = False
+                        If Not ftp.FtpDelete(FilesPath & f) Then risultato = False
                     Next
 
                     ts.Complete()
@@ -734,8 +731,7 @@ Namespace Manager
                 Try
                     Dim risultato As Boolean = True
 
-                    Dim FTPPath, tmpPath, ZipName As String
-                    FTPPath = Now.Year & Now.Month & Now.Day & Now.Hour & Now.Minute & Now.Second
+                    Dim tmpPath, ZipName As String
                     ZipName = "DataSync.zip"
                     tmpPath = System.IO.Path.GetTempPath()
 
@@ -746,18 +742,18 @@ Namespace Manager
                     Directory.CreateDirectory(tmpPath & IN_NegoziNameFolder)
                     Threading.Thread.Sleep(50)
 
-                    creaZipFile(tmpPath & "IN_Negozi\" & ZipName, LSTfiles)
+                    creaZipFile(tmpPath & IN_NegoziNameFolder & "\" & ZipName, LSTfiles)
                     ftp = New FTPclient(Me.mFilesFtpPath, Negozio.CodiceNegozio, Negozio.FTPPassword)
 
-                    Dim FilessPath As String
+                    Dim FilesPath As String
                     If chiamante = TipoChiamante.Server Then
-                        FilessPath = "/IN/"
+                        FilesPath = "/IN/"
                     Else
-                        FilessPath = "/OUT/"
+                        FilesPath = "/OUT/"
                     End If
                     ' An upload failure returns False. Exceptions from zipping or connecting are
                     ' rethrown wrapped instead.
-                    If Not ftp.Upload(tmpPath & "IN_Negozi\" & ZipName, FilessPath & ZipName) Then
+                    If Not ftp.Upload(tmpPath & IN_NegoziNameFolder & "\" & ZipName, FilesPath & ZipName) Then
                         risultato = False
                     End If
 
@@ -783,7 +779,7 @@ Namespace Manager
             Using ts As New TransactionScope(TransactionScopeOption.Required, SQLDatabase.objTO)
                 Try
                     Dim FTPfileList, FTPFiles As FTPdirectory
-                    Dim FilessPath As String
+                    Dim FilesPath As String
                     Dim lstStr As List(Of String) = New List(Of String)
                     Dim FTPFile As FTPfileInfo
                     Dim tmpPath As String
@@ -802,13 +798,13 @@ Namespace Manager
                     controllaCartelleBase()
 
                     If chiamante = TipoChiamante.Server Then
-                        FilessPath = "/OUT/"
+                        FilesPath = "/OUT/"
                     Else
-                        FilessPath = "/IN/"
+                        FilesPath = "/IN/"
                     End If
 
                     RaiseEvent OperazioneInCorso(2, 6)
-                    FTPfileList = ftp.ListDirectoryDetail(FilessPath)
+                    FTPfileList = ftp.ListDirectoryDetail(FilesPath)
                     FTPFiles = FTPfileList.GetFiles("")
                     For Each FTPFile In FTPFiles
                         If Not ftp.Download(FTPFile.FullName, mFilesDstPath & "IN_Negozi\" & Negozio.CodiceNegozio & "\" & Path.GetFileName(FTPFile.Filename), True) Then
@@ -896,7 +892,7 @@ Namespace Manager
 
                     Dim s As Stream
                     Dim theEntry As ZipEntry
-                    Dim filepath As FileStream
+                    Dim outputStream As FileStream
                     Dim zipMode As ZipFile = New ZipFile(fpath)
                     ' The trailing separator limits the prefix test below to paths inside this
                     ' folder. With a destination of C:\t\x, a resolved entry of C:\t\x2\a.xml
@@ -926,19 +922,19 @@ Namespace Manager
                                 Threading.Thread.Sleep(50)
                             End If
 
-                            filepath = File.Open(entryFullPath, FileMode.Create)
+                            outputStream = File.Open(entryFullPath, FileMode.Create)
                             Do
                                 data = s.Read(data1, 0, size)
-                                If data > 0 Then filepath.Write(data1, 0, data) Else Exit Do
+                                If data > 0 Then outputStream.Write(data1, 0, data) Else Exit Do
                             Loop
-                            filepath.Close()
-                            filepath.Dispose()
+                            outputStream.Close()
+                            outputStream.Dispose()
                         End If
                     Next
 
                     theEntry = Nothing
                     s = Nothing
-                    filepath = Nothing
+                    outputStream = Nothing
                     size = Nothing
                     data = Nothing
                     data1 = Nothing
@@ -968,7 +964,7 @@ Namespace Manager
             Using ts As New TransactionScope(TransactionScopeOption.Required, SQLDatabase.objTO)
                 Try
                     Dim ZipFiles As ZipOutputStream
-                    Dim ZipFile As FileStream
+                    Dim SourceStream As FileStream
                     Dim newEntry As ZipEntry
                     Dim buffer As Byte()
                     Dim datasize As Integer
@@ -977,20 +973,19 @@ Namespace Manager
                     Dim Crc As ICSharpCode.SharpZipLib.Checksum.Crc32 = New ICSharpCode.SharpZipLib.Checksum.Crc32()
                     ZipFiles.SetLevel(LivelloCompressione)
 
-                    For Each RemoteFile As String In sourceFiles
-                        newEntry = New ZipEntry(Path.GetFileName(RemoteFile))
-                        ZipFile = File.OpenRead(RemoteFile)
+                    For Each SourceFile As String In sourceFiles
+                        newEntry = New ZipEntry(Path.GetFileName(SourceFile))
+                        SourceStream = File.OpenRead(SourceFile)
 
-                        ' The upper-bound form (200000) - 1 gives exactly 200000 elements,
-                        ' allocated anew for each file.
-                        buffer = New Byte((200000) - 1) {}
+                        ' 200000 bytes, allocated anew for each file.
+                        buffer = New Byte(199999) {}
                         Crc.Reset()
                         ZipFiles.PutNextEntry(newEntry)
 
                         ' Reads until the position reaches the length, so an empty file gets an
                         ' entry with no data.
-                        Do While ZipFile.Position < ZipFile.Length
-                            datasize = ZipFile.Read(buffer, 0, buffer.Length)
+                        Do While SourceStream.Position < SourceStream.Length
+                            datasize = SourceStream.Read(buffer, 0, buffer.Length)
                             ZipFiles.Write(buffer, 0, datasize)
                             Crc.Update(New ArraySegment(Of Byte)(buffer, 0, datasize))
                         Loop
@@ -998,9 +993,9 @@ Namespace Manager
                         ' CRC, size and the file's creation time are set on the entry after its
                         ' data was written.
                         newEntry.Crc = Crc.Value
-                        newEntry.DateTime = File.GetCreationTime(RemoteFile)
-                        newEntry.Size = ZipFile.Length
-                        ZipFile.Close()
+                        newEntry.DateTime = File.GetCreationTime(SourceFile)
+                        newEntry.Size = SourceStream.Length
+                        SourceStream.Close()
                     Next
 
                     ZipFiles.Finish()
@@ -1029,10 +1024,10 @@ Namespace Manager
                     End If
                     Directory.CreateDirectory(tmpPath)
                     Threading.Thread.Sleep(50)
-                    Dim FilessPath As String = "/IN/"
+                    Dim FilesPath As String = "/IN/"
 
 
-                    FTPfileList = ftp.ListDirectoryDetail(FilessPath)
+                    FTPfileList = ftp.ListDirectoryDetail(FilesPath)
                     FTPFiles = FTPfileList.GetFiles("")
                     For Each FTPFile As FTPfileInfo In FTPFiles
                         If Not ftp.Download(FTPFile.FullName, tmpPath & "\" & Path.GetFileName(FTPFile.Filename), True) Then
