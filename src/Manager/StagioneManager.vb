@@ -189,8 +189,7 @@ Public Class Stagione
             Else
                 ' This is the two-digit year followed by the first letter of the season name. For
                 ' example, year "24" with PE gives "24P".
-                Dim str As String = Anno & [Enum].GetName(GetType(TipoStagione), mTipoStagione).Substring(0, 1)
-                AnnoStagione = str
+                AnnoStagione = Anno & [Enum].GetName(GetType(TipoStagione), mTipoStagione).Substring(0, 1)
             End If
         End Get
     End Property
@@ -321,7 +320,7 @@ Public Class Stagione
     ''' starts.
     ''' </summary>
     Public Shared Function StagioneCorrente(ByVal appNegozio As NegoziManager.Negozio, ByVal Data As Date) As String
-        Dim Anno As String = Nothing
+        Dim CodiceStagione As String = Nothing
         Dim comCerca As System.Data.Common.DbCommand
         ' The command is shared, so it is built on every call instead of in Init.
         comCerca = MyCastDB.NuovoCommand("SELECT TOP(1) Stagione + Anno AS Stagione FROM Stagione WHERE (DataInizio <= @Data) AND (IDNegozio = @Negozio) ORDER BY DataInizio DESC")
@@ -333,9 +332,9 @@ Public Class Stagione
                 comCerca.Connection = objConnection
                 comCerca.Parameters("@Data").Value = Data
                 comCerca.Parameters("@Negozio").Value = appNegozio.CodiceNegozio
-                Anno = comCerca.ExecuteScalar()
+                CodiceStagione = comCerca.ExecuteScalar()
             End Using
-            Return Anno
+            Return CodiceStagione
         Catch ex As Exception
             Call fendalia.common.MyLog.SystemError("Stagione", "Errore nel recupero della stagione alla data", ex)
             ' An error is logged and returns Nothing, the same result as when no season matches.

@@ -381,15 +381,15 @@ Public Class SyncManager
     ' @DT Datatable della tabella Importata
     '------------------------------------------------------------------------------------------------------------
     Sub importaDTDesVar(ByVal DT As DataTable)
-        Dim DesVarMan As Fendalia.common.DesvarManager
-        Dim DesVar As fendalia.Common.DesvarManager.DesVar
+        Dim DesVarMan As fendalia.common.DesvarManager
+        Dim DesVar As fendalia.common.DesvarManager.DesVar
         Dim r As DataRow
         Try
             Dim intAvanzamento As Integer
-            DesVarMan = New Fendalia.common.DesvarManager()
+            DesVarMan = New fendalia.common.DesvarManager()
             For Each r In DT.Rows
                 ' The argument order differs from the SELECT: ID is passed last.
-                DesVar = New fendalia.Common.DesvarManager.DesVar(r.Item("Chiave"), r.Item("Codice"), r.Item("Descrizione"), r.Item("Sequenza"), r.Item("ID"))
+                DesVar = New fendalia.common.DesvarManager.DesVar(r.Item("Chiave"), r.Item("Codice"), r.Item("Descrizione"), r.Item("Sequenza"), r.Item("ID"))
 
                 DesVarMan.nuovo(DesVar)
                 intAvanzamento += 1
