@@ -4,6 +4,8 @@ Imports Microsoft.Win32
 Imports System.ServiceProcess
 Imports Scontistica.fendalia.common
 
+#End Region
+
 Module MSDTC
 
     ''' <summary>
@@ -14,8 +16,8 @@ Module MSDTC
         Dim MSDTCKeyRead As RegistryKey = Nothing
         Dim MSDTCKeyWrite As RegistryKey = Nothing
         Try
-            MSDTCKeyRead = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\MSDTC", False)
-            MSDTCKeyWrite = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\MSDTC", True)
+            MSDTCKeyRead = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\MSDTC", False)
+            MSDTCKeyWrite = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\MSDTC", True)
 
             '' AllowOnlySecureRpcCalls
             Dim RestartService As Boolean = False
@@ -42,8 +44,8 @@ Module MSDTC
             MSDTCKeyRead.Close()
             MSDTCKeyWrite.Close()
 
-            MSDTCKeyRead = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\MSDTC\\Security", False)
-            MSDTCKeyWrite = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\MSDTC\\Security", True)
+            MSDTCKeyRead = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\MSDTC\Security", False)
+            MSDTCKeyWrite = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\MSDTC\Security", True)
 
             '' "NetworkDtcAccess"
             Dim iNetworkDtcAccess As Integer = MSDTCKeyRead.GetValue("NetworkDtcAccess", 0)
@@ -133,4 +135,3 @@ Module MSDTC
     End Sub
 
 End Module
-#End Region
