@@ -92,29 +92,27 @@ Public Class frmCreaInsieme
     Private Function GetBarcode(ByVal decValore As Decimal, ByVal dtaScadenza As Date, ByVal intIDSconto As Integer) As String
         Dim str As String = Format(dtaScadenza, "yy") & GetMese(dtaScadenza) & Format(dtaScadenza, "dd") & Format(decValore, "00")
         Dim strIDSconto As String = Format(intIDSconto, "0000000") 'ID
-        Dim pippo As Integer
+        Dim intCarattere As Integer
         Dim Barcode As String = ""
         For x As Integer = 0 To 6
-            pippo = Asc(str.ToCharArray().ElementAt(x)) + CInt(strIDSconto.Substring(6 - x, 1))
-            If pippo >= 48 + 10 Then
-                pippo += 7
+            intCarattere = Asc(str.ToCharArray().ElementAt(x)) + CInt(strIDSconto.Substring(6 - x, 1))
+            If intCarattere >= 48 + 10 Then
+                intCarattere += 7
             End If
-            Select Case pippo
+            Select Case intCarattere
                 Case 91
-                    pippo = Asc("A")
+                    intCarattere = Asc("A")
                 Case 92
-                    pippo = Asc("F")
+                    intCarattere = Asc("F")
                 Case 93
-                    pippo = Asc("I")
+                    intCarattere = Asc("I")
                 Case 94
-                    pippo = Asc("D")
-                Case Else
-                    pippo = pippo
+                    intCarattere = Asc("D")
             End Select
-            If pippo >= 91 Then
+            If intCarattere >= 91 Then
                 MsgBox("ufffffff")
             End If
-            Barcode &= Chr(pippo)
+            Barcode &= Chr(intCarattere)
         Next
         intIDSconto += CInt(Manager.CFGManager.ChiaveCript)
         Barcode &= Format(intIDSconto, "0000000") 'ID

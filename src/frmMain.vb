@@ -85,7 +85,7 @@ Public Class frmMain
     ''' EsportazioneCompleta, an outer error is always shown and never rethrown.
     ''' </summary>
     Private Sub EsportazioneNegozio(ByRef blnVisualizzaMessaggio As Boolean)
-        Dim dbc As dbcommand
+        Dim dbc As DbCommand
         Dim dblln As DbDataReader = Nothing
         Try
             Dim objNM As New NegoziManager
@@ -726,7 +726,7 @@ Public Class frmMain
     ''' failures are ignored, so only a connection or scope failure reaches the Catch and rolls
     ''' back.
     ''' </summary>
-    Private Sub ImportaInsieme(ByRef dataSconti As DataTable, ByVal blnVisualizzaMessaggio As Boolean)
+    Private Sub ImportaInsieme(ByRef dataInsiemi As DataTable, ByVal blnVisualizzaMessaggio As Boolean)
         Dim dbc As DbCommand = MyCastDB.NuovoCommand("INSERT INTO [Insieme] " &
                                                  "([ID],[DataCreazione] ,[ChiaveCript],[Note],[UserIns],[DataIns],[UserMod],[DataMod]) " &
                                                  " VALUES (@ID,@DataCreazione,@ChiaveCript,@Note, @UserIns, " &
@@ -744,7 +744,7 @@ Public Class frmMain
         Using tc As New Transactions.TransactionScope(Transactions.TransactionScopeOption.Required, fendalia.common.SQLDatabase.objTO)
             Try
                 Using conn As DbConnection = fendalia.common.SQLDatabase.getNewOpenConnection
-                    For Each dr As DataRow In dataSconti.Rows
+                    For Each dr As DataRow In dataInsiemi.Rows
                         Try
                             If Not CFGManager.Modalita.ToUpper = "SERVER" Then
 
@@ -886,13 +886,13 @@ Public Class frmMain
     ''' and 30 * 100 / 15 = 200. Both labels are formatted to whole units.
     ''' </summary>
     Private Sub CaricaImporti()
-        Dim lngSomma As Decimal
+        Dim decSomma As Decimal
         For Each b As Buono In lstBuoni
-            lngSomma += b.Valore
+            decSomma += b.Valore
         Next
 
-        lblSconto.Text = Format(lngSomma, "0")
-        lblImportoMinimo.Text = Format((lngSomma * 100) / CFGManager.PercentualeSconto, "0")
+        lblSconto.Text = Format(decSomma, "0")
+        lblImportoMinimo.Text = Format((decSomma * 100) / CFGManager.PercentualeSconto, "0")
 
     End Sub
 
